@@ -43,8 +43,8 @@ Public Class frmHalbrPlot
             .TextBox1.Text = Microsoft.VisualBasic.Str(verx)
             .TextBox2.Text = Microsoft.VisualBasic.Str(very)
             Dim str As String
-            str = "Perspektive: x=1, y=0,6" & Chr$(13) & Chr$(10) & _
-                  "Draufsicht: x=0, y=1" & Chr$(13) & Chr$(10) & "Seitenansicht: x=1, y=0"
+            str = "Perspektive: x=1, y=0,6" & Chr(13) & Chr(10) & _
+                  "Draufsicht: x=0, y=1" & Chr(13) & Chr(10) & "Seitenansicht: x=1, y=0"
             .Label6.Text = str
             .Label7.Text = ""
             .GroupBox2.Text = "Darstellung "
