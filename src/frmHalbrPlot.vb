@@ -282,10 +282,10 @@ Public Class frmHalbrPlot
         Dim p As Graphics = Me.CreateGraphics
 
         ' horizontal
-        XL1 = (-Bx / 2 + verx * (lx - By / 2))
-        XL3 = (Bx / 2 + verx * (lx - By / 2))
-        XL2 = (-Bx / 2 + verx * (lx + By / 2))
-        XL4 = (Bx / 2 + verx * (lx + By / 2))
+        XL1 = (-Bx / 2 + verx * (ly - By / 2))
+        XL3 = (Bx / 2 + verx * (ly - By / 2))
+        XL2 = (-Bx / 2 + verx * (ly + By / 2))
+        XL4 = (Bx / 2 + verx * (ly + By / 2))
         ' vertikal
         YL1 = (-By / 2 * very)
         YL2 = (By / 2 * very)
@@ -310,9 +310,8 @@ Public Class frmHalbrPlot
         Dim z As Single
         Dim Ix1, Iy1 As Integer
         z = -1.0E+06
-        ' The search starts at index 1, so row 0 and column 0 never set the scale.
-        For Ix1 = 1 To nTx
-            For Iy1 = 1 To nTy
+        For Ix1 = 0 To nTx
+            For Iy1 = 0 To nTy
                 If Math.Abs(AZ(Ix1, Iy1)) > z Then z = Math.Abs(AZ(Ix1, Iy1))
             Next Iy1
         Next Ix1

@@ -239,10 +239,9 @@ Module modHalbr
                 If Math.Abs(sig_A(i, j)) > Math.Abs(maxSig) Then maxSig = sig_A(i, j)
             Next
         Next
-        ' Only entries 1 and 2 are rewritten here. Entry 2 now holds the stress, and its unit is
-        ' fixed rather than taken from strEHS.
+        ' Only entries 1 and 3 are rewritten here, with the maxima of the totals.
         strZahl(1) = maxvz.ToString("##0.00 mm")
-        strZahl(2) = maxSig.ToString("##0.00 kN/m²")
+        strZahl(3) = maxSig.ToString("##0.00 ") & strEHS
     End Sub
     Public Sub Vorbelegung()
         strEHL = "m"
