@@ -84,7 +84,7 @@ Module modHalbr
                     Ky = y0 + y + Y1(k)
                     ' z must not be zero, because several atan arguments below divide by z.
                     r = (Kx ^ 2 + Ky ^ 2 + z ^ 2) ^ 0.5
-                    E = 2 * (1 - mue) * (Kx * Math.Atan(Ky / r) + Ky * Math.Atan(Kx / r))
+                    E = 2 * (1 - mue) * (Kx * Math.Log(Ky + r) + Ky * Math.Log(Kx + r))
                     E = E - (1 - 2 * mue) * z * Math.Atan(Kx * Ky / z / r)
                     c = c + E * (-1) ^ k
                 Next
@@ -102,13 +102,13 @@ Module modHalbr
                     Ky = y0 + y + Y1(k)
                     r = (Kx ^ 2 + Ky ^ 2 + z ^ 2) ^ 0.5
 
-                    a = z * Math.Atan(Ky / r)
-                    E = Ky * Math.Log(z + r) + z * Math.Atan(Ky / r)
+                    a = z * Math.Log(Ky + r)
+                    E = Ky * Math.Log(z + r) + z * Math.Log(Ky + r)
                     ' When a corner lies within 1e-6 of the line Kx=0, the terms that divide by Kx
                     ' are replaced by the constant-angle branch.
                     If Math.Abs(Kx) > 0.000001 Then
                         E = E + Kx * Math.Atan(Ky / Kx)
-                        E = a + (1 - 2 * mue) * (E - Math.Atan(Ky * z / Kx / r))
+                        E = a + (1 - 2 * mue) * (E - Kx * Math.Atan(Ky * z / Kx / r))
                     Else
                         E = E + Kx * Math.PI / 2
                         E = a + (1 - 2 * mue) * (E - Math.PI / 2)
@@ -216,8 +216,8 @@ Module modHalbr
                     ' Kx values closer to zero than 1e-6 are replaced by +1e-6 so that the
                     ' divisions by G stay finite.
                     If Math.Abs(G) < 0.000001 Then G = 0.000001
-                    a = z * Math.Atan(Ky / r)
-                    a = a - (1 - 2 * mue) * (Ky * Math.Log(z + r) + z * Math.Atan(Ky / r) + Kx * (Math.Atan(Ky / G) - Math.Atan(Ky * z / (G * r))))
+                    a = z * Math.Log(Ky + r)
+                    a = a - (1 - 2 * mue) * (Ky * Math.Log(z + r) + z * Math.Log(Ky + r) + Kx * (Math.Atan(Ky / G) - Math.Atan(Ky * z / (G * r))))
                     E = E + a * (-1) ^ k
                 Next
                 vz = vzFaktor * E * 1000
