@@ -137,6 +137,7 @@ Public Class frmHalbrPlot
             zentx = (X0 - (dx) * MA) / 2
         End If
         zenty = (Y0 - (dy) * MA) / 2 ' Zentrierung y-Achse
+        p.Dispose()
 
     End Sub
 
@@ -171,6 +172,7 @@ Public Class frmHalbrPlot
             ' Quantities 1 and 2 are always drawn light green.
             cfz = Color.LightGreen ' für Str- und Vert-Linie
         End If
+        Dim Stift As New Pen(cfz)
 
         ' Koordinatensystem
         Plotten_Sys()
@@ -195,7 +197,8 @@ Public Class frmHalbrPlot
                     End If
                 End If
                 ' BY0 - y flips the axis, because screen y grows downward.
-                p.DrawLine(New Pen(cfz), x1, BY0 - y1, x2, BY0 - y2)
+                Stift.Color = cfz
+                p.DrawLine(Stift, x1, BY0 - y1, x2, BY0 - y2)
             Next Ix2
         Next Iy2
         For Iy2 = 0 To nTy - 1
@@ -211,7 +214,8 @@ Public Class frmHalbrPlot
                         cfz = Color.Blue
                     End If
                 End If
-                p.DrawLine(New Pen(cfz), x1, BY0 - y1, x2, BY0 - y2)
+                Stift.Color = cfz
+                p.DrawLine(Stift, x1, BY0 - y1, x2, BY0 - y2)
             Next Ix2
         Next Iy2
 
@@ -225,10 +229,13 @@ Public Class frmHalbrPlot
                     ' Each base line runs from the flat grid point up to its lifted value.
                     y2 = CInt(XR + MA * (yP(Ix1, Iy1) - YA) + AZ(Ix1, Iy1) * MS + zenty)
                     cfz = Color.Gray
-                    p.DrawLine(New Pen(cfz), x1, BY0 - y1, x2, BY0 - y2)
+                    Stift.Color = cfz
+                    p.DrawLine(Stift, x1, BY0 - y1, x2, BY0 - y2)
                 Next Ix1
             Next Iy1
         End If
+        Stift.Dispose()
+        p.Dispose()
 
     End Sub
 
@@ -270,6 +277,7 @@ Public Class frmHalbrPlot
         Next iy
 
         If blnLastfläche = True Then Plotten_Last()
+        p.Dispose()
 
     End Sub
 
@@ -302,6 +310,7 @@ Public Class frmHalbrPlot
         p.DrawLine(Stift2, x2, BY0 - y2, x4, BY0 - y2)
         p.DrawLine(Stift2, x1, BY0 - y1, x2, BY0 - y2)
         p.DrawLine(Stift2, x3, BY0 - y1, x4, BY0 - y2)
+        p.Dispose()
 
     End Sub
 
@@ -339,7 +348,7 @@ Public Class frmHalbrPlot
 
         If IP1 = 0 Then IP1 = 1
         IP1 = IP1 + 1
-        If IP1 = 7 Then
+        If IP1 = 6 Then
             Label3.Text = "Wiederholung"
         Else
             Label3.Text = ""
@@ -366,6 +375,7 @@ Public Class frmHalbrPlot
         Me.Refresh()
     End Sub
     Public Sub textbox1_leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.Leave
+        Wert1 = verx
         EingPr(TextBox1.Text) ' verz_x 
         verx = Wert1
 
@@ -375,6 +385,7 @@ Public Class frmHalbrPlot
 
     Public Sub textbox2_leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox2.Leave
 
+        Wert1 = very
         EingPr(TextBox2.Text) ' verz_y 
         very = Wert1
         Me.Refresh()
@@ -388,7 +399,7 @@ Public Class frmHalbrPlot
         If Math.Abs(qh) > 0.0 Then
             CheckBox1.Checked = False   ' Symmetriebelastung
         Else
-            If CheckBox1.Checked = False Then
+            If CheckBox1.Checked = True Then
                 blnSymmetrie = True   '   Symmetrie
             Else
                 blnSymmetrie = False

@@ -111,7 +111,7 @@ Module modHalbr
                         E = a + (1 - 2 * mue) * (E - Kx * Math.Atan(Ky * z / Kx / r))
                     Else
                         E = E + Kx * Math.PI / 2
-                        E = a + (1 - 2 * mue) * (E - Math.PI / 2)
+                        E = a + (1 - 2 * mue) * (E - Kx * Math.PI / 2)
                     End If
                     c = c + E * (-1) ^ k
                 Next

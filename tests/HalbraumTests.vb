@@ -117,6 +117,12 @@ Public Class HalbraumTests
         Assert.True(blnGrundlinien)
         Assert.False(blnLastfläche)
         Assert.False(plot.CheckBox1.Checked)
+        ' ohne Horizontallast folgt die Symmetrie dem Häkchen
+        plot = Berechnen()
+        plot.CheckBox1.Checked = True
+        Assert.True(blnSymmetrie)
+        plot.CheckBox1.Checked = False
+        Assert.False(blnSymmetrie)
     End Sub
 
     <Fact>
