@@ -28,7 +28,7 @@ Public Class frmHalbrPlot
     Shared Stift2 As New Pen(Color.Gray, 2)
     Shared Wert1 As Single
 
-    Private Sub frmPlat1Plot_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub frmHalbrPlot_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         With Me
             .WindowState = FormWindowState.Normal
             .Text = "Grafik - Darstellung"
@@ -56,7 +56,7 @@ Public Class frmHalbrPlot
         End With
     End Sub
     
-    Private Sub frmPlat1Plot_paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
+    Private Sub frmHalbrPlot_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
   
         ' The plot is drawn only while ix is 0, and every paint pass counts ix up. Button1,
         ' Button3 and the load handler reset ix to 0 so that the next paint draws again.
