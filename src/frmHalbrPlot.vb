@@ -40,12 +40,10 @@ Public Class frmHalbrPlot
             .GroupBox1.Text = "Verzerrung "
             .Label4.Text = "x-Richtung"
             .Label5.Text = "y-Richtung"
-            .TextBox1.Text = Microsoft.VisualBasic.Str(verx)
-            .TextBox2.Text = Microsoft.VisualBasic.Str(very)
-            Dim str As String
-            str = "Perspektive: x=1, y=0,6" & Chr(13) & Chr(10) & _
-                  "Draufsicht: x=0, y=1" & Chr(13) & Chr(10) & "Seitenansicht: x=1, y=0"
-            .Label6.Text = str
+            .TextBox1.Text = Str(verx)
+            .TextBox2.Text = Str(very)
+            .Label6.Text = "Perspektive: x=1, y=0,6" & vbCrLf & _
+                  "Draufsicht: x=0, y=1" & vbCrLf & "Seitenansicht: x=1, y=0"
             .Label7.Text = ""
             .GroupBox2.Text = "Darstellung "
             .CheckBox1.Text = "Symmetrie"
