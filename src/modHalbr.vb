@@ -143,7 +143,7 @@ Module modHalbr
                     E = a / (Kx ^ 2 + z ^ 2) / r
                     E = E - 2 * mue * Math.Atan(a / z ^ 2 / r)
                     ' For a corner on Kx≈0, both atan terms that divide by Kx are left out.
-                    If Math.Abs(x0 + x + X1(k)) > 0.000001 Then
+                    If Math.Abs(Kx) > 0.000001 Then
                         E = E - (1 - 2 * mue) * Math.Atan(Ky / Kx)
                         E = E + (1 - 2 * mue) * Math.Atan(Ky * z / Kx / r)
                     End If
@@ -162,7 +162,7 @@ Module modHalbr
                     a = Kx * Ky * z
                     E = a / (Ky ^ 2 + z ^ 2) / r
                     E = E - 2 * mue * Math.Atan(a / z ^ 2 / r)
-                    If Math.Abs(y0 + y + Y1(k)) > 0.000001 Then
+                    If Math.Abs(Ky) > 0.000001 Then
                         E = E - (1 - 2 * mue) * Math.Atan(Kx / Ky)
                         E = E + (1 - 2 * mue) * Math.Atan(Kx * z / Ky / r)
                     End If
